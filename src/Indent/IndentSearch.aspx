@@ -1,4 +1,4 @@
-<%@ Page Language="vb" AutoEventWireup="false" CodeFile="IndentSearch.aspx.vb" EnableEventValidation="false" Inherits="IndentSearch" %>
+<%@ Page Language="vb" AutoEventWireup="false" CodeBehind="IndentSearch.aspx.vb" EnableEventValidation="false" Inherits="IndentSearch" %>
 
 <!DOCTYPE html PUBLIC "-//W3C//DTD XHTML 1.0 Transitional//EN" "http://www.w3.org/TR/xhtml1/DTD/xhtml1-transitional.dtd">
 <html xmlns="http://www.w3.org/1999/xhtml">
@@ -86,7 +86,7 @@
                 </div>
             </ProgressTemplate>
         </asp:UpdateProgress>
-        <asp:UpdatePanel runat="server" ID="UpdatePanel1" style="padding: 2px;">
+        <asp:UpdatePanel runat="server" ID="UpdatePanel1">
             <ContentTemplate>
                 <div id="PatientSearch" runat="server" class="LGBorder LGShadow" style="overflow: hidden; height: 170px;
                     background-color: rgba(133, 133, 133, 0.04); width: 100%;  color: Black; box-sizing: border-box;
