@@ -7,11 +7,16 @@
     <link href="../css/FDStyle.css" rel="stylesheet" type="text/css" />
     <link href="../jqueryui/css/cupertino/jquery-ui-1.10.0.custom.css" rel="stylesheet" type="text/css" />
     <link href="../jqueryui/css/listbox.css" rel="stylesheet" />
+    <script src="../Scripts/jquery-1.10.2.min.js"></script>
     <script src="../jqueryui/js/listbox.js"></script>
     
     <link rel="stylesheet" href="../css/EMRStyle.css"  type="text/css"/>
     <link rel="stylesheet" href="../css/EMRPatientRecord.css"  type="text/css"/>
     <script language="javascript" type="text/javascript">
+        function ShowError(title, message) {
+            alert(message);
+        }
+
         function handleKeyDown() {
             var code = event.keyCode;
 

@@ -248,7 +248,7 @@ Partial Public Class IndentSearch
         cmbUOM.SelectedIndex = 0
         _genFun.RunScript(Me, "$('#divSearch').hide();$('.cssNoContent').hide();", True)
     End Sub
-    Protected Sub btnMedSearch_Click(sender As Object, e As EventArgs) Handles btnMedSearch.Click
+    Protected Sub btnMedSearch_Click(sender As Object, e As EventArgs) Handles btnMedSearch.Click, btnSearch.Click
         FillItems("")
     End Sub
 End Class
