@@ -1,7 +1,3 @@
-Imports System.IO
-Imports System.Web.Security
-Imports System.Web.UI
-
 ''' <summary>Helpers the pages share: the session check, the error log and the startup scripts.</summary>
 Public Class GenFunction
 
