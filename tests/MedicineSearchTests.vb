@@ -13,7 +13,7 @@ Public Class MedicineSearchTests
             {"cmbMedType", {"MT1=ALLOPATHY", "MT2=SURGICAL"}}, {"cmbGeneric", {"CM1=AMOXICILLIN", "CM2=PARACETAMOL"}},
             {"cmbmanufacture", {"MF1=ACME PHARMA", "MF2=ZENITH LABS"}}}
         For Each list In expected
-            Dim options = (From m As Match In Regex.Matches(Regex.Match(_site.Html, "<select name=""" & list.Key & """.*?</select>", RegexOptions.Singleline).Value, "value=""([^""]*)"">([^<]*)</option>")
+            Dim options = (From m As Match In Regex.Matches(_site.SelectHtml(list.Key), "value=""([^""]*)"">([^<]*)</option>")
                            Select m.Groups(1).Value & "=" & m.Groups(2).Value).ToList()
             Assert.Equal("=", options(0))
             Assert.Equal(list.Value.OrderBy(Function(o) o), options.Skip(1).OrderBy(Function(o) o))
@@ -44,7 +44,7 @@ Public Class MedicineSearchTests
     Public Sub Clear_EmptiesTheFields()
         Dim _site = Site.SignIn()
         _site.PostBack("cmbMedGroup=G1", "txtMedicine=AMOXY", "txtMedicineAlias=AMX", "chkMedicine=on", "__EVENTTARGET=btnClear")
-        Assert.Matches("<option selected=""selected"" value="""">", Regex.Match(_site.Html, "<select name=""cmbMedGroup"".*?</select>", RegexOptions.Singleline).Value)
+        Assert.Matches("<option selected=""selected"" value="""">", _site.SelectHtml("cmbMedGroup"))
         Assert.Matches("<input name=""txtMedicine"" id=""txtMedicine"" type=""text"" value=""""", _site.Html)
         Assert.Matches("<input name=""txtMedicineAlias"" id=""txtMedicineAlias"" type=""text"" value=""""", _site.Html)
         Assert.DoesNotMatch("<input[^>]*id=""chkMedicine""[^>]*checked", _site.Html)

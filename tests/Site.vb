@@ -7,10 +7,10 @@ Public Class Site
     Public Html As String
 
     ''' <summary>Opens the page, which sends a new session to the sign-in stand-in, and signs in at an outlet.</summary>
-    Public Shared Function SignIn(Optional ByVal Query As String = "", Optional ByVal OutletCode As String = "OU1") As Site
+    Public Shared Function SignIn(Optional ByVal Query As String = "") As Site
         Dim _site As New Site()
         _site.Send(HttpMethod.Get, BaseUrl & PagePath & Query, Nothing)
-        _site.PostBack("txtOutletCode=" & OutletCode, "txtOutletName=MAIN", "btnSignIn=Sign in")
+        _site.PostBack("txtOutletCode=OU1", "txtOutletName=MAIN", "btnSignIn=Sign in")
         Return _site
     End Function
 
@@ -32,6 +32,11 @@ Public Class Site
         Url = _response.RequestMessage.RequestUri.ToString()
         Html = _response.Content.ReadAsStringAsync().Result
     End Sub
+
+    ''' <summary>The html of the select with this name.</summary>
+    Public Function SelectHtml(ByVal Name As String) As String
+        Return Regex.Match(Html, "<select name=""" & Name & """.*?</select>", RegexOptions.Singleline).Value
+    End Function
 
     ''' <summary>The cells of the result table's rows, as text.</summary>
     Public Function Rows() As List(Of String())
