@@ -102,5 +102,6 @@ Public Class MedicineSearchTests
         Assert.Equal({"O'BRIEN SYRUP"}, _site.Names())
         _site.PostBack("txtMedicineAlias=b's", Search)
         Assert.Equal({"O'BRIEN SYRUP"}, _site.Names())
+        Assert.Equal({"OB'S", "O'BRIEN SYRUP"}, From m As Match In Regex.Matches(_site.Html, "title='([^']*)'") Take 2 Select WebUtility.HtmlDecode(m.Groups(1).Value))
     End Sub
 End Class

@@ -43,7 +43,7 @@ Public Class Site
         Dim _rows As New List(Of String())
         For Each tr As Match In Regex.Matches(Regex.Match(Html, "<tbody>(.*?)</tbody>", RegexOptions.Singleline).Value, "<tr>(.*?)</tr>", RegexOptions.Singleline)
             _rows.Add((From td As Match In Regex.Matches(tr.Value, "<td[^>]*>(.*?)</td>", RegexOptions.Singleline)
-                       Select Regex.Replace(td.Groups(1).Value, "<[^>]+>", "").Trim()).ToArray())
+                       Select WebUtility.HtmlDecode(Regex.Replace(td.Groups(1).Value, "<[^>]+>", "").Trim())).ToArray())
         Next
         Return _rows
     End Function

@@ -177,36 +177,36 @@ Partial Public Class IndentSearch
                     _sb.AppendLine("<tr>")
                     'if width is 84px then breakable is not working
                     _sb.AppendLine("<td  style='width:75px !important' >" + _rowindex.ToString + "")
-                    _sb.AppendLine(" <input type='hidden' id='hdnItCode' value='" & If(IsDBNull(row("IT_CODE")), "", row("IT_CODE")) & "' />")
+                    _sb.AppendLine(" <input type='hidden' id='hdnItCode' value='" & HttpUtility.HtmlEncode(If(IsDBNull(row("IT_CODE")), "", row("IT_CODE"))) & "' />")
                     _sb.AppendLine("</td>")
                     'ALIAS IT_ALIAS
-                    _sb.AppendLine("<td align='left' style='width:75px !important' class='tdFix' title='" & If(IsDBNull(row("ITC_ALIAS")), "", row("ITC_ALIAS")) & "' >" & If(IsDBNull(row("ITC_ALIAS")), "", row("ITC_ALIAS")) & "")
-                    _sb.AppendLine(" <input type='hidden' id='hdnItDesc' value='" & If(IsDBNull(row("ITC_DESC")), "", row("ITC_DESC")) & "' />")
+                    _sb.AppendLine("<td align='left' style='width:75px !important' class='tdFix' title='" & HttpUtility.HtmlEncode(If(IsDBNull(row("ITC_ALIAS")), "", row("ITC_ALIAS"))) & "' >" & HttpUtility.HtmlEncode(If(IsDBNull(row("ITC_ALIAS")), "", row("ITC_ALIAS"))) & "")
+                    _sb.AppendLine(" <input type='hidden' id='hdnItDesc' value='" & HttpUtility.HtmlEncode(If(IsDBNull(row("ITC_DESC")), "", row("ITC_DESC"))) & "' />")
                     _sb.AppendLine("</td>")
                     'DESCRIPTION ITC_DESC
-                    _sb.AppendLine("<td align='left' style='width:300px !important' class='tdFix' title='" & If(IsDBNull(row("ITC_DESC")), "", row("ITC_DESC")) & "' >" & If(IsDBNull(row("ITC_DESC")), "", row("ITC_DESC")) & "</td>")
+                    _sb.AppendLine("<td align='left' style='width:300px !important' class='tdFix' title='" & HttpUtility.HtmlEncode(If(IsDBNull(row("ITC_DESC")), "", row("ITC_DESC"))) & "' >" & HttpUtility.HtmlEncode(If(IsDBNull(row("ITC_DESC")), "", row("ITC_DESC"))) & "</td>")
 
 
                     'GROUP
-                    _sb.AppendLine("<td align='left'  class='tdFix' title='" & If(IsDBNull(row("MGC_DESC")), "", row("MGC_DESC")) & "' >" & If(IsDBNull(row("MGC_DESC")), "", row("MGC_DESC")) & "</td>")
+                    _sb.AppendLine("<td align='left'  class='tdFix' title='" & HttpUtility.HtmlEncode(If(IsDBNull(row("MGC_DESC")), "", row("MGC_DESC"))) & "' >" & HttpUtility.HtmlEncode(If(IsDBNull(row("MGC_DESC")), "", row("MGC_DESC"))) & "</td>")
                     'SUBGROUP
-                    _sb.AppendLine("<td align='left'  class='tdFix' title='" & If(IsDBNull(row("SGC_DESC")), "", row("SGC_DESC")) & "' >" & If(IsDBNull(row("SGC_DESC")), "", row("SGC_DESC")) & "</td>")
+                    _sb.AppendLine("<td align='left'  class='tdFix' title='" & HttpUtility.HtmlEncode(If(IsDBNull(row("SGC_DESC")), "", row("SGC_DESC"))) & "' >" & HttpUtility.HtmlEncode(If(IsDBNull(row("SGC_DESC")), "", row("SGC_DESC"))) & "</td>")
                     'category
-                    _sb.AppendLine("<td align='left'  class='tdFix' title='" & If(IsDBNull(row("MCC_DESC")), "", row("MCC_DESC")) & "' >" & If(IsDBNull(row("MCC_DESC")), "", row("MCC_DESC")) & "</td>")
+                    _sb.AppendLine("<td align='left'  class='tdFix' title='" & HttpUtility.HtmlEncode(If(IsDBNull(row("MCC_DESC")), "", row("MCC_DESC"))) & "' >" & HttpUtility.HtmlEncode(If(IsDBNull(row("MCC_DESC")), "", row("MCC_DESC"))) & "</td>")
                     'subcategory
-                    _sb.AppendLine("<td align='left'  class='tdFix' title='" & If(IsDBNull(row("SCC_DESC")), "", row("SCC_DESC")) & "' >" & If(IsDBNull(row("SCC_DESC")), "", row("SCC_DESC")) & "</td>")
+                    _sb.AppendLine("<td align='left'  class='tdFix' title='" & HttpUtility.HtmlEncode(If(IsDBNull(row("SCC_DESC")), "", row("SCC_DESC"))) & "' >" & HttpUtility.HtmlEncode(If(IsDBNull(row("SCC_DESC")), "", row("SCC_DESC"))) & "</td>")
 
                     'tax
-                    _sb.AppendLine("<td align='left'  class='tdFix' title='" & If(IsDBNull(row("TXC_DESC")), "", row("TXC_DESC")) & "' >" & If(IsDBNull(row("TXC_DESC")), "", row("TXC_DESC")) & "</td>")
+                    _sb.AppendLine("<td align='left'  class='tdFix' title='" & HttpUtility.HtmlEncode(If(IsDBNull(row("TXC_DESC")), "", row("TXC_DESC"))) & "' >" & HttpUtility.HtmlEncode(If(IsDBNull(row("TXC_DESC")), "", row("TXC_DESC"))) & "</td>")
                     'uom
-                    _sb.AppendLine("<td align='left'  class='tdFix' title='" & If(IsDBNull(row("UNC_DESC")), "", row("UNC_DESC")) & "' >" & If(IsDBNull(row("UNC_DESC")), "", row("UNC_DESC")) & "</td>")
+                    _sb.AppendLine("<td align='left'  class='tdFix' title='" & HttpUtility.HtmlEncode(If(IsDBNull(row("UNC_DESC")), "", row("UNC_DESC"))) & "' >" & HttpUtility.HtmlEncode(If(IsDBNull(row("UNC_DESC")), "", row("UNC_DESC"))) & "</td>")
 
                     'type
-                    _sb.AppendLine("<td align='left' style='  width: 12%;'  class='tdFix' title='" & If(IsDBNull(row("MTC_DESC")), "", row("MTC_DESC")) & "' >" & If(IsDBNull(row("MTC_DESC")), "", row("MTC_DESC")) & "</td>")
+                    _sb.AppendLine("<td align='left' style='  width: 12%;'  class='tdFix' title='" & HttpUtility.HtmlEncode(If(IsDBNull(row("MTC_DESC")), "", row("MTC_DESC"))) & "' >" & HttpUtility.HtmlEncode(If(IsDBNull(row("MTC_DESC")), "", row("MTC_DESC"))) & "</td>")
                     'gen
-                    _sb.AppendLine("<td align='left'  style=' margin-left: 10px;' class='tdFix' title='" & If(IsDBNull(row("CMC_DESC")), "", row("CMC_DESC")) & "' >" & If(IsDBNull(row("CMC_DESC")), "", row("CMC_DESC")) & "</td>")
+                    _sb.AppendLine("<td align='left'  style=' margin-left: 10px;' class='tdFix' title='" & HttpUtility.HtmlEncode(If(IsDBNull(row("CMC_DESC")), "", row("CMC_DESC"))) & "' >" & HttpUtility.HtmlEncode(If(IsDBNull(row("CMC_DESC")), "", row("CMC_DESC"))) & "</td>")
                     'manu
-                    _sb.AppendLine("<td align='left'  class='tdFix' title='" & If(IsDBNull(row("MFC_DESC")), "", row("MFC_DESC")) & "' >" & If(IsDBNull(row("MFC_DESC")), "", row("MFC_DESC")) & "</td>")
+                    _sb.AppendLine("<td align='left'  class='tdFix' title='" & HttpUtility.HtmlEncode(If(IsDBNull(row("MFC_DESC")), "", row("MFC_DESC"))) & "' >" & HttpUtility.HtmlEncode(If(IsDBNull(row("MFC_DESC")), "", row("MFC_DESC"))) & "</td>")
                     _sb.AppendLine("</tr>")
                 Next
                 _sb.AppendLine("</tbody>")
@@ -222,6 +222,8 @@ Partial Public Class IndentSearch
             End If
         Catch ex As Exception
             _genFun.AddToLogFile("Method : " + System.Reflection.MethodInfo.GetCurrentMethod().Name + " , Exception: " + ex.Message + " Exception Path : " + HttpContext.Current.Request.RawUrl, ex, "", "")
+            _genFun.RunScript(Me, "ShowError('Error','Search failed.');", True)
+            divSearch.Visible = False
         Finally
             _genFun.RunScript(Me, "$('.divNormalMessage').hide();", True)
         End Try
