@@ -7,7 +7,6 @@ Imports System.Text
 Partial Public Class IndentSearch
     Inherits System.Web.UI.Page
     Implements System.Web.SessionState.IRequiresSessionState
-    Dim _DtList As New DataTable
     Dim _dt As New DataTable
     Dim _genFun As New GenFunction
 
